@@ -84,7 +84,7 @@ Public Class LandMarks
 				lngLandmarks = LM.CountOfLandmarkPointsByRect(brRect, astrTypes)
 
 				If lngLandmarks > 0 Then
-					If lmTypes(i).ShapeType = LM.ShapeType.Point Then
+					If lmTypes(i).ShapeType = Global.TerraService.LM.ShapeType.Point Then
 						' The " (count)" suffix is cut off again in btnGetLMs_Click, so both
 						' places must keep this format.
 						lstTypes.Items.Add(lmTypes(i).Type & " (" & lngLandmarks.ToString() & ")")
