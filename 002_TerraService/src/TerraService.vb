@@ -65,6 +65,8 @@ Public Class TerraService
         Me.mnuPixel.Enabled = False
         'Initiate the Help about dialog
         Me.frmTSHelp = New TSHelp
+        'The modeless Landmarks form hands its choice over when it hides
+        AddHandler PublicVars.frmLandmarks.VisibleChanged, AddressOf TerraService_GotFocus
         'Enable the TerraServer-USA menu if IE 5.x or later is installed
         If System.IO.File.Exists(strIE) Then
             Me.mnuTS.Enabled = True
@@ -1302,12 +1304,14 @@ Public Class TerraService
         PublicVars.blnIsFromPlaces = True
         PublicVars.blnEnterPlace = False
         PublicVars.frmPlaces.ShowDialog()
+        TerraService_GotFocus(Me, e)
     End Sub
 
     Private Sub mnuPlacesNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPlacesNew.Click
         PublicVars.blnIsFromPlaces = True
         PublicVars.blnEnterPlace = True
         PublicVars.frmPlaces.ShowDialog()
+        TerraService_GotFocus(Me, e)
     End Sub
 
     Private Sub mnuLandmarksShow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLandmarksShow.Click
@@ -1316,8 +1320,9 @@ Public Class TerraService
     End Sub
 
     ''' <summary>
-    ''' The Places and Landmarks dialogs set PublicVars flags and return here when the main form
-    ''' regains focus. Each flag is cleared so the work runs once per dialog use.
+    ''' The Places and Landmarks dialogs set PublicVars flags and return here when they close or
+    ''' hide, and when the main form regains focus. Each flag is cleared so the work runs once per
+    ''' dialog use.
     ''' </summary>
     Private Sub TerraService_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.GotFocus
         If PublicVars.blnIsFromPlaces Then
