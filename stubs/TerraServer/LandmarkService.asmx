@@ -1,0 +1,1 @@
+<%@ WebService Class="TerraServer.LandmarkService, TerraServer" %>

@@ -1,0 +1,1 @@
+<%@ WebService Class="TerraServer.TerraService2, TerraServer" %>
