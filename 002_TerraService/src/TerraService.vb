@@ -1301,16 +1301,18 @@ Public Class TerraService
     End Function
 
     Private Sub mnuPlacesSel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPlacesSel.Click
-        PublicVars.blnIsFromPlaces = True
         PublicVars.blnEnterPlace = False
         PublicVars.frmPlaces.ShowDialog()
+        'Flagged once the dialog is gone: Mono may raise GotFocus while it is open
+        PublicVars.blnIsFromPlaces = True
         TerraService_GotFocus(Me, e)
     End Sub
 
     Private Sub mnuPlacesNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPlacesNew.Click
-        PublicVars.blnIsFromPlaces = True
         PublicVars.blnEnterPlace = True
         PublicVars.frmPlaces.ShowDialog()
+        'Flagged once the dialog is gone: Mono may raise GotFocus while it is open
+        PublicVars.blnIsFromPlaces = True
         TerraService_GotFocus(Me, e)
     End Sub
 
