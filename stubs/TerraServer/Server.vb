@@ -21,47 +21,55 @@ Module Server
         Console.WriteLine("TerraServer stand-in listening on 127.0.0.1:" & args(0))
         Do
             Dim client As TcpClient = listener.AcceptTcpClient()
-            ThreadPool.QueueUserWorkItem(Sub() Serve(client, host))
+            Dim thrClient As New Thread(Sub() Serve(client, host))
+            thrClient.IsBackground = True
+            thrClient.Start()
         Loop
     End Sub
 
     ''' <summary>
-    ''' Reads one request, hands it to ASP.NET and writes back its answer, then closes the
-    ''' connection.
+    ''' Reads the requests of one connection, hands each to ASP.NET and writes back its answer,
+    ''' until the client closes the connection.
     ''' </summary>
     Private Sub Serve(ByVal client As TcpClient, ByVal host As AspHost)
         Try
             Using client
                 Dim stream As NetworkStream = client.GetStream()
-                Dim astrLines() As String = ReadHead(stream).Split(New String() {vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
-                Dim astrRequest() As String = astrLines(0).Split(" "c)
-                Dim headers As New List(Of String())
-                Dim intLength As Integer = 0
-                For Each strLine As String In astrLines.Skip(1)
-                    Dim intColon As Integer = strLine.IndexOf(":"c)
-                    Dim strName As String = strLine.Substring(0, intColon).Trim()
-                    Dim strValue As String = strLine.Substring(intColon + 1).Trim()
-                    headers.Add(New String() {strName, strValue})
-                    If String.Equals(strName, "Content-Length", StringComparison.OrdinalIgnoreCase) Then intLength = CInt(strValue)
-                    If String.Equals(strName, "Expect", StringComparison.OrdinalIgnoreCase) Then Send(stream, Encoding.ASCII.GetBytes("HTTP/1.1 100 Continue" & vbCrLf & vbCrLf))
-                Next
-                Dim abytBody(intLength - 1) As Byte
-                Dim intRead As Integer = 0
-                Do While intRead < intLength
-                    Dim n As Integer = stream.Read(abytBody, intRead, intLength - intRead)
-                    If n = 0 Then Exit Do
-                    intRead += n
+                Dim strHead As String = ReadHead(stream)
+                Do Until strHead = ""
+                    Dim astrLines() As String = strHead.Split(New String() {vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+                    Dim astrRequest() As String = astrLines(0).Split(" "c)
+                    Dim headers As New List(Of String())
+                    Dim intLength As Integer = 0
+                    For Each strLine As String In astrLines.Skip(1)
+                        Dim intColon As Integer = strLine.IndexOf(":"c)
+                        Dim strName As String = strLine.Substring(0, intColon).Trim()
+                        Dim strValue As String = strLine.Substring(intColon + 1).Trim()
+                        headers.Add(New String() {strName, strValue})
+                        If String.Equals(strName, "Content-Length", StringComparison.OrdinalIgnoreCase) Then intLength = CInt(strValue)
+                        If String.Equals(strName, "Expect", StringComparison.OrdinalIgnoreCase) Then Send(stream, Encoding.ASCII.GetBytes("HTTP/1.1 100 Continue" & vbCrLf & vbCrLf))
+                    Next
+                    Dim abytBody(intLength - 1) As Byte
+                    Dim intRead As Integer = 0
+                    Do While intRead < intLength
+                        Dim n As Integer = stream.Read(abytBody, intRead, intLength - intRead)
+                        If n = 0 Then Exit Do
+                        intRead += n
+                    Loop
+                    ' A proxied request names the whole URI; ASP.NET wants the path alone.
+                    Dim strTarget As String = astrRequest(1)
+                    If strTarget.StartsWith("http://") Then strTarget = New Uri(strTarget).PathAndQuery
+                    Dim strQuery As String = ""
+                    If strTarget.Contains("?") Then
+                        strQuery = strTarget.Substring(strTarget.IndexOf("?"c) + 1)
+                        strTarget = strTarget.Substring(0, strTarget.IndexOf("?"c))
+                    End If
+                    Send(stream, host.Process(astrRequest(0), strTarget.TrimStart("/"c), strQuery, headers.ToArray(), abytBody))
+                    strHead = ReadHead(stream)
                 Loop
-                ' A proxied request names the whole URI; ASP.NET wants the path alone.
-                Dim strTarget As String = astrRequest(1)
-                If strTarget.StartsWith("http://") Then strTarget = New Uri(strTarget).PathAndQuery
-                Dim strQuery As String = ""
-                If strTarget.Contains("?") Then
-                    strQuery = strTarget.Substring(strTarget.IndexOf("?"c) + 1)
-                    strTarget = strTarget.Substring(0, strTarget.IndexOf("?"c))
-                End If
-                Send(stream, host.Process(astrRequest(0), strTarget.TrimStart("/"c), strQuery, headers.ToArray(), abytBody))
             End Using
+        Catch exc As IOException
+            ' The client dropped the connection.
         Catch exc As Exception
             Console.Error.WriteLine(exc.ToString())
         End Try
@@ -127,7 +135,7 @@ Public Class Request
 
     Public Function Answer() As Byte()
         Dim strHead As String = "HTTP/1.1 " & intStatus & " " & strStatus & vbCrLf & responseHeaders.ToString() & _
-            "Content-Length: " & responseBody.Length & vbCrLf & "Connection: close" & vbCrLf & vbCrLf
+            "Content-Length: " & responseBody.Length & vbCrLf & vbCrLf
         Return Encoding.ASCII.GetBytes(strHead).Concat(responseBody.ToArray()).ToArray()
     End Function
 
@@ -172,7 +180,7 @@ Public Class Request
     End Sub
 
     Public Overrides Sub SendUnknownResponseHeader(ByVal name As String, ByVal value As String)
-        If name <> "Content-Length" And name <> "Connection" Then responseHeaders.Append(name & ": " & value & vbCrLf)
+        If name <> "Content-Length" Then responseHeaders.Append(name & ": " & value & vbCrLf)
     End Sub
 
     Public Overrides Sub SendResponseFromMemory(ByVal data() As Byte, ByVal length As Integer)
