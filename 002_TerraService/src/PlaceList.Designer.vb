@@ -86,6 +86,7 @@ Partial Class PlaceList
         '
         'PlaceList
         '
+        Me.AcceptButton = Me.btnFind
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.CancelButton = Me.btnCancel
         Me.ClientSize = New System.Drawing.Size(384, 318)
