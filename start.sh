@@ -12,7 +12,7 @@ if [ -z "${DISPLAY:-}" ]; then
   export DISPLAY=:58
   Xvfb "$DISPLAY" -screen 0 1024x768x24 -nolisten tcp & pids+=($!)
   for i in $(seq 50); do [ -e /tmp/.X11-unix/X58 ] && break; sleep 0.2; done
-  openbox 2>/dev/null & pids+=($!)
+  openbox >/dev/null 2>&1 & pids+=($!)
 fi
-for i in $(seq 50); do (echo >"/dev/tcp/127.0.0.1/$port") 2>/dev/null && break; sleep 0.2; done
+for i in $(seq 50); do (: <"/dev/tcp/127.0.0.1/$port") 2>/dev/null && break; sleep 0.2; done
 http_proxy=http://127.0.0.1:$port mono 002_TerraService/src/bin/Debug/net48/TerraService.exe
