@@ -178,7 +178,7 @@ Namespace TS
     End Enum
 
     ''' <summary>
-    ''' The service reads the metres per pixel from the member's name, so the names must stay.
+    ''' Enum members are sent by name, and the name gives the metres per pixel.
     ''' </summary>
     <System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://terraserver-usa.com/terraserver/")>  _
     Public Enum Scale
