@@ -49,9 +49,6 @@ Friend Module Ui
     Private failure As Exception
 
     Private Function StartUiThread() As Control
-        ' The test host has not the binding redirect of the program's .config for the reader of
-        ' the forms' resources.
-        AddHandler AppDomain.CurrentDomain.AssemblyResolve, Function(sender, e) If(e.Name.StartsWith("System.Resources.Extensions,"), Assembly.LoadFrom(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(Ui).Assembly.Location), "System.Resources.Extensions.dll")), Nothing)
         Dim ready As New ManualResetEvent(False)
         Dim ctlInvoker As Control = Nothing
         Dim uiThread As New Thread(Sub()
@@ -108,16 +105,15 @@ Friend Module Ui
     End Sub
 
     ''' <summary>
-    ''' Lets the forms handle their events until done() holds, for at most intSeconds.
+    ''' Lets the forms handle their events until done() holds, for at most 15 s.
     ''' </summary>
-    Public Function WaitFor(ByVal done As Func(Of Boolean), Optional ByVal intSeconds As Integer = 15) As Boolean
-        Dim datEnd As Date = Now.AddSeconds(intSeconds)
+    Public Sub WaitFor(ByVal done As Func(Of Boolean))
+        Dim datEnd As Date = Now.AddSeconds(15)
         Do Until done() Or Now > datEnd
             Application.DoEvents()
             Thread.Sleep(20)
         Loop
-        Return done()
-    End Function
+    End Sub
 
     ''' <summary>
     ''' Once a form that is() picks is shown and ready() holds, act() answers it; act must
