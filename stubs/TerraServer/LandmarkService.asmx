@@ -1,1 +1,2 @@
+<%-- Stand-in for the Landmark web service: see LandmarkService.vb. --%>
 <%@ WebService Class="TerraServer.LandmarkService, TerraServer" %>
