@@ -5,7 +5,7 @@ Imports System.Drawing.Imaging
 Imports System.Math
 
 ''' <summary>
-''' Read-only dialog filled from PublicVars; closing hides it, so one instance is reused.
+''' Read-only modal dialog filled from PublicVars; ShowDialog does not dispose it on closing, so one instance is reused.
 ''' </summary>
 Public Class ImageData
 
@@ -96,14 +96,7 @@ Public Class ImageData
         ByVal sender As System.Object, _
         ByVal e As System.EventArgs) Handles btnClose.Click
 
-        Me.Hide()
-    End Sub
-
-    Private Sub ImageData_Closing(ByVal sender As Object, _
-        ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Me.Hide()
-        ' Cancelling stops the form from being disposed, so later activations can show it again.
-        e.Cancel = True
+        Me.DialogResult = DialogResult.OK
     End Sub
 
 End Class

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Places List dialog. In Selection lists the places inside the current image; New Selection
 ''' lists the places whose name matches what the user types. The chosen place goes back to the
-''' main window through PublicVars.strCity and strState; closing only hides the dialog.
+''' main window through PublicVars.strCity and strState; the dialog ends through its DialogResult.
 ''' </summary>
 Public Class PlaceList
 
@@ -92,7 +92,7 @@ Public Class PlaceList
         If lstPlaces.SelectedIndex >= 0 Then
             PublicVars.strCity = aplPlaces(lstPlaces.SelectedIndex).Place.City
             PublicVars.strState = aplPlaces(lstPlaces.SelectedIndex).Place.State
-            Hide()
+            DialogResult = DialogResult.OK
         End If
     End Sub
 
@@ -101,12 +101,7 @@ Public Class PlaceList
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        Hide()
-    End Sub
-
-    Private Sub PlaceList_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Me.Hide()
-        e.Cancel = True
+        DialogResult = DialogResult.Cancel
     End Sub
 
 End Class
