@@ -291,8 +291,13 @@ Public Class JobTests
     Public Sub Copy_CtrlCPutsTheBitmapOnTheClipboard()
         Ui.Run(Sub(frm)
                    frm.Press(MouseButtons.Left)
+                   ' Image Data opened and closed first: the main window must still take the keys.
+                   Ui.Answer(Of ImageData)(Function(d) True, Sub(d) d.btnClose.PerformClick())
+                   frm.Press(MouseButtons.Right)
                    Clipboard.SetText("nothing yet")
-                   frm.Press(Keys.Control Or Keys.C)
+                   ' Typed as a user does, through the X server to the window that has the focus.
+                   Pumped("xdotool", "key --clearmodifiers ctrl+c")
+                   Ui.WaitFor(Function() Not Clipboard.ContainsText())
                    ' Mono hands a bitmap on the clipboard to other programs as an X pixmap.
                    Assert.Contains("PIXMAP", ClipboardTargets())
                End Sub)
@@ -344,12 +349,19 @@ Public Class JobTests
     End Sub
 
     Private Shared Function ClipboardTargets() As String
-        Dim strTargets As String = Nothing
-        Dim thrXclip As New Threading.Thread(Sub() strTargets = Command("xclip", "-selection clipboard -t TARGETS -o", 10))
-        thrXclip.Start()
         ' The clipboard's owner, this thread, answers xclip while it waits.
-        Ui.WaitFor(Function() Not thrXclip.IsAlive)
-        Return strTargets
+        Return Pumped("xclip", "-selection clipboard -t TARGETS -o")
+    End Function
+
+    ''' <summary>
+    ''' Runs a command while this UI thread goes on handling the forms' events.
+    ''' </summary>
+    Private Shared Function Pumped(ByVal strProgram As String, ByVal strArguments As String) As String
+        Dim strOutput As String = Nothing
+        Dim thrCommand As New Threading.Thread(Sub() strOutput = Command(strProgram, strArguments, 10))
+        thrCommand.Start()
+        Ui.WaitFor(Function() Not thrCommand.IsAlive)
+        Return strOutput
     End Function
 
     Private Shared Function Command(ByVal strProgram As String, ByVal strArguments As String, ByVal intSeconds As Integer) As String
