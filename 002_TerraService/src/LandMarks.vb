@@ -25,6 +25,7 @@ Public Class LandMarks
 	Private aptLatLon() As LM.LonLatPt
 	Private lmPoint As LM.LonLatPt = New LM.LonLatPt
 	Private strTempCity As String
+	Private blnListsLoaded As Boolean
 
 	''' <summary>
 	''' Landmark_Activating handles showing the form.  It will connect to the service, and lists all point landmark types that have hits.
@@ -34,10 +35,14 @@ Public Class LandMarks
 	Private Sub LandMarks_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 
 		' These fields are only set when a landmark is chosen, so reopening the dialog at that
-		' same point keeps the current lists and makes no service calls.
-		If PublicVars.dblLonPoint = dblLastLon And PublicVars.dblLatPoint = dblLastLat Then
+		' same point keeps the current lists and makes no service calls. So does focusing the
+		' dialog again while the image is still the one whose lists were loaded in full.
+		If PublicVars.dblLonPoint = dblLastLon And PublicVars.dblLatPoint = dblLastLat Or _
+			blnListsLoaded And llpNW.Lat = PublicVars.dblLatNW And llpNW.Lon = PublicVars.dblLonNW And _
+			llpSE.Lat = PublicVars.dblLatSE And llpSE.Lon = PublicVars.dblLonSE Then
 			Return
 		End If
+		blnListsLoaded = False
 
 		Me.Text = "Landmarks in " & PublicVars.strCity & ", " & PublicVars.strState
 
@@ -77,7 +82,7 @@ Public Class LandMarks
 		Dim astrTypes(0) As String
 		Dim lst As LM.ShapeType
 
-		For i = 0 To lmTypes.Length - 2
+		For i = 0 To lmTypes.Length - 1
 			astrTypes(0) = lmTypes(i).Type
 			'Guts out any landmark types that return a nothing at a glance for optimization purpose
 			If InStr("Institution Recreation Area Transportation Terminal Unknown", astrTypes(0)) = 0 Then
@@ -97,6 +102,7 @@ Public Class LandMarks
 		If lstTypes.Items.Count > 0 Then
 			btnGetLMs.Enabled = True
 		End If
+		blnListsLoaded = True
 
 		Me.Cursor = Cursors.Default
 

@@ -218,6 +218,12 @@ Friend Module Ui
         Dim astrTypes() As String = frmLandmarks.lstTypes.Items.Cast(Of String).ToArray()
         frmLandmarks.lstTypes.SetItemChecked(Array.FindIndex(astrTypes, Function(t) t.StartsWith(strType & " (")), True)
         frmLandmarks.btnGetLMs.PerformClick()
+        ' A look at the map before choosing: the dialog, focused again, keeps its lists.
+        frm.Activate()
+        WaitFor(Function() frm.ContainsFocus)
+        frmLandmarks.Activate()
+        Dim datSettled As Date = Now.AddSeconds(0.5)
+        WaitFor(Function() frmLandmarks.ContainsFocus And Now > datSettled)
         frmLandmarks.lstLandmarks.SelectedItem = strLandmark
         frmLandmarks.btnGetLM.PerformClick()
         Return astrTypes
