@@ -82,7 +82,7 @@ Public Class ImageData
         Dim dblRatio As Double = PublicVars.dblImageDistX / PublicVars.dblImageDistY
 
         ' Replace JPEG string
-        lblImageBytes.Text = Replace(lblImageBytes.Text, "JPEG", _
+        lblImageBytes.Text = Replace("JPEG Bitmap Size, bytes:", "JPEG", _
             PublicVars.strRawFormat)
 
         ' 1234567 shows as "1,234,567"; zero shows as "0".

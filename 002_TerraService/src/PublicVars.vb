@@ -41,8 +41,9 @@ Module PublicVars
         dblLonDif = dblLon1 - dblLon2
         dblCompute = Math.Sin(DegreesToRadians(dblLat1)) * Math.Sin(DegreesToRadians(dblLat2)) + Math.Cos(DegreesToRadians(dblLat1)) * Math.Cos(DegreesToRadians(dblLat2)) * Math.Cos(DegreesToRadians(dblLonDif))
         ' The result is the central angle in radians, from 0 to pi. It is turned back into degrees
-        ' only because the mile factors below are per degree.
-        dblCompute = Math.Acos(dblCompute)  'Get the radians
+        ' only because the mile factors below are per degree. Rounding can take the cosine of
+        ' two equal points just above 1, so it is kept at 1 there.
+        dblCompute = Math.Acos(Math.Min(dblCompute, 1))  'Get the radians
         dblCompute = RadiansToDegrees(dblCompute) 'Get the degrees
         'Now calculate the distance -
         '	Degrees * 60 gives Nautical miles
