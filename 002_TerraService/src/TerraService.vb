@@ -172,6 +172,8 @@ Public Class TerraService
             Me.lblHoriz.Visible = True
             Application.DoEvents()
             Me.Invalidate()
+            ' A failed fetch has shown its error already; nothing is saved and no menu changes.
+            If bmpImage Is Nothing Then Return
             'Save bitmap to file if navigating (leaving default) or if user checks save files menu item 
             'but don't save files if getting image dates
             If dblLatNav = 0 And dblLonNav = 0 And Me.mnuThemeSaveFiles.Checked And Not Me.mnuThemeGetDates.Checked Then
@@ -244,6 +246,7 @@ Public Class TerraService
             Dim strErr As String = "Error displaying image from locally saved file."
             MsgBox(strErr & exc.StackTrace, MsgBoxStyle.Exclamation, "Error Displaying Image")
         Finally
+            grpImage.Dispose()
             If Not bmpLocalImage Is Nothing Then
                 bmpLocalImage.Dispose()
             End If
@@ -396,9 +399,9 @@ Public Class TerraService
                             PublicVars.strRawFormat = "GIF"
                         ElseIf imImage.RawFormat() Is Imaging.ImageFormat.Png Or InStr(UCase(strRawProps), wiaPNG) > 0 Then
                             PublicVars.strRawFormat = "PNG"
-                        ElseIf imImage.RawFormat() Is Imaging.ImageFormat.Tiff Or InStr(UCase(strRawProps), wiaJPEG) > 0 Then
+                        ElseIf imImage.RawFormat() Is Imaging.ImageFormat.Tiff Or InStr(UCase(strRawProps), wiaTIFF) > 0 Then
                             PublicVars.strRawFormat = "TIFF"
-                        ElseIf imImage.RawFormat() Is Imaging.ImageFormat.Bmp Or InStr(UCase(strRawProps), wiaTIFF) > 0 Then
+                        ElseIf imImage.RawFormat() Is Imaging.ImageFormat.Bmp Or InStr(UCase(strRawProps), wiaBMP) > 0 Then
                             PublicVars.strRawFormat = "BMP"
                         Else
                             PublicVars.strRawFormat = "Unknown"
@@ -459,6 +462,7 @@ Public Class TerraService
                 Next
                 intTileCountX = intTileCountX + 1
             Next
+            grpImage.Dispose()
 
             'Calculate data acquisition time
             PublicVars.lngGetImageTime = Now.Ticks - PublicVars.lngGetImageTime
@@ -523,7 +527,7 @@ Public Class TerraService
                 Else
                     pnGridLines = New Pen(Color.White, 2)
                 End If
-                If Me.mnuThemeGridlines.Checked And (Not (Me.blnIsTopoMap And Me.blnTopoFile) Or (Not Me.blnIsTopoMap And Me.blnPhotoFile)) Then
+                If Me.mnuThemeGridlines.Checked And Not ((Me.blnIsTopoMap And Me.blnTopoFile) Or (Not Me.blnIsTopoMap And Me.blnPhotoFile)) Then
                     'Place lines on horizontal and vertical tile edges
                     For intX = 0 To UBound(aptfLinesHor, 1)
                         e.Graphics.DrawLine(pnGridLines, aptfLinesHor(intX, 0), aptfLinesHor(intX, 1))
@@ -596,13 +600,13 @@ Public Class TerraService
                         ' west-east label horizontal.
                         sfVert.FormatFlags = 0
                         .DrawString(strWestEast, fntArial, brSolidWhite, 290, 450, sfVert)
-                        pnGridLines.Dispose()
                         pnDistArrowHead.Dispose()
                         fntArial.Dispose()
                         brSolidWhite.Dispose()
                         sfVert.Dispose()
                     End With
                 End If
+                pnGridLines.Dispose()
             Catch exc As Exception
                 Dim strErr As String = "Error in overridden OnPaint event handler."
                 MsgBox(strErr & exc.StackTrace, MsgBoxStyle.Exclamation, "OnPaint Exception")
@@ -617,7 +621,7 @@ Public Class TerraService
                 Dim intX As Integer
                 Try
                     e.Graphics.DrawImage(bmpImage, 0, 0, bmpImage.Width, bmpImage.Height)
-                    If Me.mnuThemeGridlines.Checked And (Not (Me.blnIsTopoMap And Me.blnTopoFile) Or (Not Me.blnIsTopoMap And Me.blnPhotoFile)) Then
+                    If Me.mnuThemeGridlines.Checked And Not ((Me.blnIsTopoMap And Me.blnTopoFile) Or (Not Me.blnIsTopoMap And Me.blnPhotoFile)) Then
                         'Place lines on horizontal and vertical tile edges
                         Dim pnGridLines As Pen
                         If Me.blnIsTopoMap Then
@@ -653,8 +657,8 @@ Public Class TerraService
 
     Private Sub mnuFileOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileOpen.Click
         Dim dlgOpen As OpenFileDialog = Me.dlgFileOpen
-        dlgOpen.ShowDialog()
         dlgOpen.InitialDirectory = strFilePath
+        dlgOpen.ShowDialog()
     End Sub
 
     ''' <summary>
@@ -667,13 +671,13 @@ Public Class TerraService
             Dim dlgOpen As OpenFileDialog = Me.dlgFileOpen
             If Mid(dlgOpen.FileName, Len(dlgOpen.FileName) - 2, 3) = "jpg" Then
                 ' Names made by the save dialog end in the theme letter followed by "16" or
-                ' "24", so the theme letter is the third character before the dot. For
+                ' "24", so the theme letter is the third character before the last dot. For
                 ' example, "SanFranciscoCA16T24.jpg" gives "T".
-                If Mid(dlgOpen.FileName, InStr(dlgOpen.FileName, ".") - 3, 1) = "T" Then
+                If Mid(dlgOpen.FileName, InStrRev(dlgOpen.FileName, ".") - 3, 1) = "T" Then
                     System.IO.File.Copy(dlgOpen.FileName, strFilePath & "\TempTopo.jpg", True)
                     blnTopoFile = True
                     blnIsTopoMap = True
-                ElseIf Mid(dlgOpen.FileName, InStr(dlgOpen.FileName, ".") - 3, 1) = "P" Then
+                ElseIf Mid(dlgOpen.FileName, InStrRev(dlgOpen.FileName, ".") - 3, 1) = "P" Then
                     System.IO.File.Copy(dlgOpen.FileName, strFilePath & "\TempPhoto.jpg", True)
                     blnPhotoFile = True
                     blnIsTopoMap = False
