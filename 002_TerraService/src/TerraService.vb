@@ -168,8 +168,8 @@ Public Class TerraService
                 bmpImage.Dispose()
             End If
             bmpImage = bmpNewImage
-            Me.lblVert.Visible = True
-            Me.lblHoriz.Visible = True
+            Me.lblVert.Visible = Not Me.mnuThemeGridlines.Checked
+            Me.lblHoriz.Visible = Not Me.mnuThemeGridlines.Checked
             Application.DoEvents()
             Me.Invalidate()
             ' A failed fetch has shown its error already; nothing is saved and no menu changes.
@@ -694,7 +694,7 @@ Public Class TerraService
                 Else
                     Me.Text = "Photo"
                 End If
-                Me.Text = Me.Text & " Image From '" & Mid(dlgOpen.FileName, InStrRev(dlgOpen.FileName, "\") + 1) & "' File" & strUSGS
+                Me.Text = Me.Text & " Image From '" & System.IO.Path.GetFileName(dlgOpen.FileName) & "' File" & strUSGS
                 UpdateDisplay(0, 0)
                 Me.mnuTheme.Enabled = False
                 Me.mnuScale.Enabled = False
@@ -992,6 +992,7 @@ Public Class TerraService
     End Sub
 
     Private Sub mnuCityMSFT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCityMSFT.Click
+        Me.mnuThemeTopo.Enabled = True
         PublicVars.strCity = "Redmond"
         PublicVars.strState = "WA"
         DeleteSavedFiles()
@@ -1306,17 +1307,17 @@ Public Class TerraService
 
     Private Sub mnuPlacesSel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPlacesSel.Click
         PublicVars.blnEnterPlace = False
-        PublicVars.frmPlaces.ShowDialog()
-        'Flagged once the dialog is gone: Mono may raise GotFocus while it is open
-        PublicVars.blnIsFromPlaces = True
+        'Flagged once the dialog is gone: Mono may raise GotFocus while it is open. Cancel
+        'leaves the image as it is.
+        If PublicVars.frmPlaces.ShowDialog() = DialogResult.OK Then PublicVars.blnIsFromPlaces = True
         TerraService_GotFocus(Me, e)
     End Sub
 
     Private Sub mnuPlacesNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPlacesNew.Click
         PublicVars.blnEnterPlace = True
-        PublicVars.frmPlaces.ShowDialog()
-        'Flagged once the dialog is gone: Mono may raise GotFocus while it is open
-        PublicVars.blnIsFromPlaces = True
+        'Flagged once the dialog is gone: Mono may raise GotFocus while it is open. Cancel
+        'leaves the image as it is.
+        If PublicVars.frmPlaces.ShowDialog() = DialogResult.OK Then PublicVars.blnIsFromPlaces = True
         TerraService_GotFocus(Me, e)
     End Sub
 

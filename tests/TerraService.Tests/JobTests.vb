@@ -44,6 +44,9 @@ Public Class JobTests
                        Assert.Equal(city.Item3, PublicVars.dblLatPoint, 4)
                        Assert.NotNull(frm.Image())
                    Next
+                   frm.mnuScale1.PerformClick()
+                   frm.mnuCityMSFT.PerformClick()
+                   Assert.True(frm.mnuThemeTopo.Enabled)
                End Sub)
     End Sub
 
@@ -69,6 +72,7 @@ Public Class JobTests
                    Dim intEdgeX As Integer = 200 - PublicVars.intOffsetX
                    frm.mnuThemeGridlines.PerformClick()
                    Assert.Equal(Color.White.ToArgb(), frm.Painted().GetPixel(intEdgeX, 240).ToArgb())
+                   frm.mnuNavNorth.PerformClick()
                    Assert.False(frm.lblVert.Visible)
                    frm.mnuThemeGridlines.PerformClick()
                    Assert.NotEqual(Color.White.ToArgb(), frm.Painted().GetPixel(intEdgeX, 240).ToArgb())
@@ -258,7 +262,7 @@ Public Class JobTests
                    frm.mnuThemeSaveFiles.PerformClick()
                    Ui.AnswerFile(strFile)
                    frm.mnuFileOpen.PerformClick()
-                   Assert.Equal("Photo Image From '" & strFile & "' File - Images from USGS", frm.Text)
+                   Assert.Equal("Photo Image From 'RedP24.jpg' File - Images from USGS", frm.Text)
                    Assert.True(frm.Image().GetPixel(10, 10).R > 240)
                    Assert.False(frm.mnuTheme.Enabled)
                    frm.mnuThemeSaveFiles.PerformClick()

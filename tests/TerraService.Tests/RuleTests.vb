@@ -107,6 +107,10 @@ Public Class RuleTests
                    Assert.Empty(astrListed)
                    Assert.Equal("TerraServer-USA Web Service - San Francisco, CA (Scale = 16 m/px) - Images from USGS", frm.Text)
                    Assert.Equal(dblLat, PublicVars.dblLatPoint)
+                   frm.mnuCityLAX.PerformClick()
+                   Ui.ChoosePlace("Atlantis", "Atlantis")
+                   frm.mnuPlacesNew.PerformClick()
+                   Assert.Equal("TerraServer-USA Web Service - Los Angeles, CA (Scale = 16 m/px) - Images from USGS", frm.Text)
                End Sub)
     End Sub
 
