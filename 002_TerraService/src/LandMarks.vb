@@ -19,8 +19,8 @@ Public Class LandMarks
 	Private llpNW As LM.LonLatPt = New LM.LonLatPt
 	Private llpSE As LM.LonLatPt = New LM.LonLatPt
 
-	Private dblLastLat As Object
-	Private dblLastLon As Object
+	Private dblLastLat As Double
+	Private dblLastLon As Double
 
 	Private aptLatLon() As LM.LonLatPt
 	Private lmPoint As LM.LonLatPt = New LM.LonLatPt
@@ -75,24 +75,22 @@ Public Class LandMarks
 		Application.DoEvents()
 
 		'Sets up some arguments that will be passed into the landmark service
-		Dim lngLandmarks As Integer
+		Dim intLandmarks As Integer
 		Dim i As Integer
-		Dim strType As String
 		' One-element array, refilled on each pass, so each type is counted on its own.
 		Dim astrTypes(0) As String
-		Dim lst As LM.ShapeType
 
 		For i = 0 To lmTypes.Length - 1
 			astrTypes(0) = lmTypes(i).Type
 			'Guts out any landmark types that return a nothing at a glance for optimization purpose
 			If InStr("Institution Recreation Area Transportation Terminal Unknown", astrTypes(0)) = 0 Then
-				lngLandmarks = LM.CountOfLandmarkPointsByRect(brRect, astrTypes)
+				intLandmarks = LM.CountOfLandmarkPointsByRect(brRect, astrTypes)
 
-				If lngLandmarks > 0 Then
+				If intLandmarks > 0 Then
 					If lmTypes(i).ShapeType = Global.TerraService.LM.ShapeType.Point Then
 						' The " (count)" suffix is cut off again in btnGetLMs_Click, so both
 						' places must keep this format.
-						lstTypes.Items.Add(lmTypes(i).Type & " (" & lngLandmarks.ToString() & ")")
+						lstTypes.Items.Add(lmTypes(i).Type & " (" & intLandmarks.ToString() & ")")
 					End If
 				End If
 
@@ -116,9 +114,9 @@ Public Class LandMarks
 	Private Sub btnGetLMs_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGetLMs.Click
 
 		Dim lmPoints As LM.LandmarkPoint()
-		Dim i, n As Integer
+		Dim n As Integer
 		Dim strItem As String
-		Dim edh As Object
+		Dim objItem As Object
 		Dim strType As String
 
 		Try
@@ -126,13 +124,13 @@ Public Class LandMarks
 			'Loops through the slected items and returns a string array of the selected types
 			Dim strTypes(lstTypes.CheckedItems.Count - 1) As String
 
-			For Each edh In lstTypes.CheckedItems
-				strType = edh.ToString()
+			For Each objItem In lstTypes.CheckedItems
+				strType = objItem.ToString()
 				' Keeps the text before the first " (", e.g. "Church (12)" gives "Church".
 				strType = Mid(strType, 1, InStr(strType, " (") - 1)
 				strTypes(n) = strType
 				n = n + 1
-			Next edh
+			Next objItem
 
 			'Calls the web service
 			lmPoints = LM.GetLandmarkPointsByRect(brRect, strTypes)
