@@ -19,8 +19,6 @@ Public Class ImageData
 
     End Sub
 
-    Private pi As Double = System.Math.PI
-
     ''' <summary>
     ''' Runs on every activation, so the fields and the distances written back to PublicVars are
     ''' recomputed each time the dialog is shown or refocused.
@@ -77,9 +75,6 @@ Public Class ImageData
 
         PublicVars.dblImageDistY = PublicVars.CalculateImageDist(PublicVars.dblTileDistY, "Y")
         txtImageDistY.Text = PublicVars.dblImageDistY.ToString
-
-        ' Calculate Image Distance ratio
-        Dim dblRatio As Double = PublicVars.dblImageDistX / PublicVars.dblImageDistY
 
         ' Replace JPEG string
         lblImageBytes.Text = Replace("JPEG Bitmap Size, bytes:", "JPEG", _
