@@ -74,7 +74,7 @@ Public Class TerraService
             Me.mnuTS.Enabled = False
         End If
         'Initialilze data display dialog to 1:64000 aerial photo
-        tsScale = tsScale.Scale16m
+        tsScale = TS.Scale.Scale16m
         strScale = "16"
         'Check the 16m/px scale ratio button
         Me.mnuScale16.Checked = True
@@ -101,7 +101,7 @@ Public Class TerraService
         If e.Button = MouseButtons.Left And bmpImage Is Nothing Then
             ' Loads the default city only while no image exists, so later left-clicks do
             ' nothing here.
-            tsScale = tsScale.Scale16m
+            tsScale = TS.Scale.Scale16m
             PublicVars.strCity = "San Francisco"
             PublicVars.strState = "CA"
             strScale = "16"
@@ -838,13 +838,13 @@ Public Class TerraService
     ''' </summary>
     Private Sub PrintPage(ByVal sender As Object, ByVal ev As Printing.PrintPageEventArgs)
         Try
-            'intVar default values assume landscape pageprint layout
-            Dim intVar As Integer = 200
+            'hLoc default values assume landscape pageprint layout
+            Dim hLoc As Integer = 200
             Dim vLoc As Integer = ev.MarginBounds.Top
             'Determine which document was printed by parsing the title for .jpg
             Dim strLine As String = Me.Text
             'Print the document title first
-            ev.Graphics.DrawString(strLine, fntPrint, Brushes.Black, intVar, vLoc, New StringFormat)
+            ev.Graphics.DrawString(strLine, fntPrint, Brushes.Black, hLoc, vLoc, New StringFormat)
             Dim ptImage As New PointF
             ptImage.X = 200
             ptImage.Y = 100
@@ -854,7 +854,7 @@ Public Class TerraService
             If InStr(strLine, ".jpg") = 0 Then
                 'Adjust horizontal text offset for portrait page layout
                 'All VB.NET documents print in landscape orientation
-                intVar = 250
+                hLoc = 250
                 vLoc = 650
                 'Strings as of April 7, 2003
                 Dim intMainString As Integer
@@ -905,9 +905,9 @@ Public Class TerraService
                                 End Select
                         End Select
                         If intSubString = 1 Then
-                            ev.Graphics.DrawString(strLine, fntPrint, Brushes.Black, intVar, vLoc, New StringFormat)
+                            ev.Graphics.DrawString(strLine, fntPrint, Brushes.Black, hLoc, vLoc, New StringFormat)
                         ElseIf intSubString = 2 Then
-                            ev.Graphics.DrawString(strLine, fntPrint, Brushes.Black, intVar, vLoc + 30, New StringFormat)
+                            ev.Graphics.DrawString(strLine, fntPrint, Brushes.Black, hLoc, vLoc + 30, New StringFormat)
                             'skip if image tile information was not obtained from GetTileMeta
                             If PublicVars.datEarliestTile = Today Or Not Me.mnuThemeGetDates.Checked Then
                                 ' Leaving after row 2 drops the date row when no dates were
@@ -915,14 +915,14 @@ Public Class TerraService
                                 Exit For
                             End If
                         Else
-                            ev.Graphics.DrawString(strLine, fntPrint, Brushes.Black, intVar, vLoc + 60, New StringFormat)
+                            ev.Graphics.DrawString(strLine, fntPrint, Brushes.Black, hLoc, vLoc + 60, New StringFormat)
                         End If
                     Next
                     'Adjust offset for each column in image information
                     If intMainString = 1 Or intMainString = 3 Then
-                        intVar += 200
+                        hLoc += 200
                     Else
-                        intVar += 100
+                        hLoc += 100
                     End If
 
                 Next
@@ -1094,7 +1094,7 @@ Public Class TerraService
         'Images < 2 m/px centered on a place are typically landmark images
         Me.mnuLandmarks.Enabled = True
         strScale = "1"
-        tsScale = tsScale.Scale1m
+        tsScale = TS.Scale.Scale1m
         ClearScaleCheck()
         Me.mnuScale1.Checked = True
         ' The saved file holds the previous scale, so it must not be reused.
@@ -1106,7 +1106,7 @@ Public Class TerraService
         Me.mnuThemeTopo.Enabled = True
         Me.mnuLandmarks.Enabled = True
         strScale = "2"
-        tsScale = tsScale.Scale2m
+        tsScale = TS.Scale.Scale2m
         ClearScaleCheck()
         Me.mnuScale2.Checked = True
         DeleteSavedFiles()
@@ -1117,7 +1117,7 @@ Public Class TerraService
         Me.mnuThemeTopo.Enabled = True
         Me.mnuLandmarks.Enabled = True
         strScale = "4"
-        tsScale = tsScale.Scale4m
+        tsScale = TS.Scale.Scale4m
         ClearScaleCheck()
         Me.mnuScale4.Checked = True
         DeleteSavedFiles()
@@ -1128,7 +1128,7 @@ Public Class TerraService
         Me.mnuThemeTopo.Enabled = True
         Me.mnuLandmarks.Enabled = True
         strScale = "8"
-        tsScale = tsScale.Scale8m
+        tsScale = TS.Scale.Scale8m
         ClearScaleCheck()
         Me.mnuScale8.Checked = True
         DeleteSavedFiles()
@@ -1139,7 +1139,7 @@ Public Class TerraService
         Me.mnuThemeTopo.Enabled = True
         Me.mnuLandmarks.Enabled = True
         strScale = "16"
-        tsScale = tsScale.Scale16m
+        tsScale = TS.Scale.Scale16m
         ClearScaleCheck()
         Me.mnuScale16.Checked = True
         DeleteSavedFiles()
@@ -1150,7 +1150,7 @@ Public Class TerraService
         Me.mnuThemeTopo.Enabled = True
         Me.mnuLandmarks.Enabled = True
         strScale = "32"
-        tsScale = tsScale.Scale32m
+        tsScale = TS.Scale.Scale32m
         ClearScaleCheck()
         Me.mnuScale32.Checked = True
         DeleteSavedFiles()
@@ -1162,7 +1162,7 @@ Public Class TerraService
         'Disable the Landmarks submenu as aerial photos or topo maps generally have no landmarks
         Me.mnuLandmarks.Enabled = False
         strScale = "64"
-        tsScale = tsScale.Scale64m
+        tsScale = TS.Scale.Scale64m
         ClearScaleCheck()
         Me.mnuScale64.Checked = True
         DeleteSavedFiles()
@@ -1174,7 +1174,7 @@ Public Class TerraService
         'Disable the Landmarks submenu as aerial photos or topo maps generally have no landmarks
         Me.mnuLandmarks.Enabled = False
         strScale = "128"
-        tsScale = tsScale.Scale128m
+        tsScale = TS.Scale.Scale128m
         ClearScaleCheck()
         Me.mnuScale128.Checked = True
         DeleteSavedFiles()
@@ -1186,7 +1186,7 @@ Public Class TerraService
         'Disable the Landmarks submenu as aerial photos or topo maps generally have no landmarks
         Me.mnuLandmarks.Enabled = False
         strScale = "256"
-        tsScale = tsScale.Scale256m
+        tsScale = TS.Scale.Scale256m
         ClearScaleCheck()
         Me.mnuScale256.Checked = True
         DeleteSavedFiles()
